@@ -34,6 +34,7 @@ Module Module1
             Console.WriteLine()
             Console.Write("Choice: ")
             sChoice = Console.ReadLine()
+            If sChoice Is Nothing Then GoTo end_program
 
             ' Matching is exact, so input such as " 1" matches nothing and the menu repeats.
             If sChoice = "1" Then
@@ -62,7 +63,11 @@ Module Module1
 
         ' The bare file name resolves against the current directory; True overwrites any existing
         ' copy, so choice 3 writes C:\Windows\System32\vb6fr.dll.
-        File.Copy(sLoc, System32 & "\" & sLoc, True)
+        Try
+            File.Copy(sLoc, System32 & "\" & sLoc, True)
+        Catch ex As Exception When TypeOf ex Is IOException OrElse TypeOf ex Is UnauthorizedAccessException
+            Console.WriteLine(sLoc & " could not be copied to " & System32 & ": " & ex.Message)
+        End Try
 
         end_program:
 

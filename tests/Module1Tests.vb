@@ -47,6 +47,13 @@ Public Class Module1Tests
         Assert.Equal("new " & file, IO.File.ReadAllText(target))
     End Sub
 
+    <Fact>
+    Public Sub MissingFilePrintsMessageInsteadOfCrashing()
+        Dim output = Run("2" & vbLf, {Windows})
+        Assert.Contains("vb6de.dll could not be copied to " & Windows, output)
+        Assert.Empty(Directory.GetFiles("."))
+    End Sub
+
     <Theory>
     <InlineData(False)>
     <InlineData(True)>
